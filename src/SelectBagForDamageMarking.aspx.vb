@@ -148,7 +148,7 @@ Partial Class BloodBank_SelectBagForDamageMarking
             End If
 
             If Len(Request("bagText")) > 0 Then
-                RunScript("$('#rptBloodBagStock_chkSelectAll').click();", True)
+                RunScript("$('[id$=_chkSelectAll]').click();", True)
             End If
         Catch ex As Exception
             Dim objgen As New GenFunction
@@ -217,7 +217,7 @@ Partial Class BloodBank_SelectBagForDamageMarking
                 If Val(e.CommandArgument) > 0 Then
                     Dim row As GridViewRow = DirectCast(DirectCast(e.CommandSource, Control).NamingContainer, GridViewRow)
                     Dim focusIndex As Integer = row.RowIndex
-                    Dim BagNo As String = DirectCast(row.FindControl("hidBagNo"), HtmlInputHidden).Value.Trim
+                    Dim BagNo As String = e.CommandArgument.ToString.Trim
 
                     RunScript("LoadEditTargetPage('" & BagNo & "')", True)
                 End If

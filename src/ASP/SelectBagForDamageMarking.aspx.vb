@@ -15,6 +15,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class bloodbank_selectbagfordamagemarking_aspx
         Inherits Global.BloodBank_SelectBagForDamageMarking
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' These are shared, so the string resource and the file dependency list are read once per
@@ -1325,7 +1326,9 @@ Namespace ASP
             UPDpanel = ctrl
             ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control7))
             ctrl.ID = "UPDpanel"
-            DirectCast(ctrl, IAttributeAccessor).SetAttribute("style", "width: 100%; height: 100%; box-sizing: border-box;")
+            ' Mono's UpdatePanel does not implement IAttributeAccessor, so the style is set only where it does.
+            Dim accessor As IAttributeAccessor = TryCast(CObj(ctrl), IAttributeAccessor)
+            If accessor IsNot Nothing Then accessor.SetAttribute("style", "width: 100%; height: 100%; box-sizing: border-box;")
             Return ctrl
         End Function
 
