@@ -8,7 +8,7 @@ SITE=$(realpath "${SITE:-site}")
 RUN=${RUN:-/tmp/bloodbank-$PORT}
 mkdir -p "$RUN"
 dotnet build src/App.vbproj -nologo -v:q -o "$SITE/bin" >"$RUN/build.log" || { cat "$RUN/build.log"; exit 1; }
-MONO_IOMAP=all setsid fastcgi-mono-server4 /applications=/:"$SITE" /socket=unix:"$RUN/fastcgi.sock" \
+setsid fastcgi-mono-server4 /applications=/:"$SITE" /socket=unix:"$RUN/fastcgi.sock" \
     /logfile="$RUN/fastcgi.log" >"$RUN/fastcgi.out" 2>&1 &
 echo $! >"$RUN/fastcgi.pid"
 sed -e "s|@PORT@|$PORT|g" -e "s|@SITE@|$SITE|g" -e "s|@RUN@|$RUN|g" host/nginx.conf >"$RUN/nginx.conf"
