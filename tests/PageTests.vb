@@ -166,6 +166,7 @@ Public Class PageTests
         PageClient.AddBag("1001", "PRBC", 350, "O+", 20)
         page.Get()
         Dim tick As String = page.RowField("1001", "chkItemSelect")
+        Assert.Contains("id=""" & tick.Replace("$", "_") & """", page.Html)
 
         page.Post("__EVENTTARGET", tick, tick, "on")
         Assert.Contains("$('#btnRegistration').removeAttr('disabled');", page.Html)
