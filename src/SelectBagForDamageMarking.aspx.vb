@@ -304,7 +304,7 @@ Partial Class BloodBank_SelectBagForDamageMarking
 
                     statusSTR = "Bag marked as Expired on " & objgen.GetDateString(System.DateTime.Now, "dd/MM/yyyy hh:mm:ss tt")
 
-                    bagStatus = obj.UpdateDamageUnusefulExpiredStatus(selectedBagNos.Trim.ToUpper, bagstatuscode, statusSTR, selectedBleedCodes, Trim(Session("HoCode")))
+                    If HasExpiryMarkingRight() Then bagStatus = obj.UpdateDamageUnusefulExpiredStatus(selectedBagNos.Trim.ToUpper, bagstatuscode, statusSTR, selectedBleedCodes, Trim(Session("HoCode")))
                 End If
             Else
                 If validateMandatoryData() = True Then
@@ -449,17 +449,26 @@ Partial Class BloodBank_SelectBagForDamageMarking
         Dim updateStatus As Boolean = False
         Dim obj As New BloodBankBLL
         Try
-            updateStatus = obj.UpdateDamageUnusefulExpiredStatus(bags, BagStatus, StatusSTR, BleedingIDS, Trim(System.Web.HttpContext.Current.Session("HoCode")))
+            If HasExpiryMarkingRight() Then updateStatus = obj.UpdateDamageUnusefulExpiredStatus(bags, BagStatus, StatusSTR, BleedingIDS, Trim(System.Web.HttpContext.Current.Session("HoCode")))
             If updateStatus = True Then
                 Return "okay"
             Else
                 Return "flop"
             End If
         Catch ex As Exception
+            Dim objgen As New GenFunction
+            objgen.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             Return "Error ... "
         Finally
 
         End Try
+    End Function
+
+    ' The right that shows the save bar (see InitializeRPTcontainerApproved), checked again before a bag is marked.
+    Private Shared Function HasExpiryMarkingRight() As Boolean
+        Dim userSession As SessionState.HttpSessionState = System.Web.HttpContext.Current.Session
+        Dim objMenuBll As New MenuBLL
+        Return objMenuBll.GetUserMenuData(userSession("HoCode"), userSession("UserCode"), userSession("UserName"), "BB", "S", "").Select("CMENU_UNIQUEID='EXPIRY MARKING'").Count > 0
     End Function
 
     Protected Sub btnCloseImgUpload_ServerClick(sender As Object, e As EventArgs) Handles btnCloseImgUpload.ServerClick

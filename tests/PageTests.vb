@@ -157,6 +157,11 @@ Public Class PageTests
         Assert.Equal("E", PageClient.Sql("SELECT Status FROM BloodBags WHERE BagNo = '1002'"))
         Assert.StartsWith("Bag marked as Expired on ", PageClient.Sql("SELECT StatusRemark FROM BloodBags WHERE BagNo = '1002'"))
 
+        PageClient.Sql("DELETE FROM UserMenuRights")
+        page.Post("__EVENTTARGET", "btnRegistration", page.RowField("1003", "chkItemSelect"), "on")
+        Assert.Contains("ShowError('Warning','Sorry, Unable to save...Something went wrong ');", page.Html)
+        Assert.Equal("S", PageClient.Sql("SELECT Status FROM BloodBags WHERE BagNo = '1003'"))
+
         page.Get("?ShowExpiry=1&bagText=1003")
         Assert.Contains("$('[id$=_chkSelectAll]').click();", page.Html)
     End Sub
@@ -222,10 +227,13 @@ Public Class PageTests
     End Sub
 
     <Fact>
-    Public Sub PageMethodAnswersFlopForNoBagAndErrorOnAFailure()
+    Public Sub PageMethodAnswersFlopForNoRightOrBagAndErrorOnAFailure()
         PageClient.AddBag("1001", "PRBC", 350, "O+", 20)
         PageClient.AddBag("2001", "PRBC", 350, "O+", 20, hoCode:="H02")
 
+        PageClient.Sql("DELETE FROM UserMenuRights")
+        Assert.Equal("flop", page.DoStatusUpdation("1001", "D", "x", "BL1001"))
+        PageClient.Sql("INSERT INTO UserMenuRights VALUES ('H01', 'U01', 'BB', 'EXPIRY MARKING')")
         Assert.Equal("flop", page.DoStatusUpdation("9999", "D", "x", ""))
         Assert.Equal("flop", page.DoStatusUpdation("2001", "D", "x", ""))
         Assert.Equal("flop", page.DoStatusUpdation("1001", "D", "x", "BL9999"))
