@@ -53,7 +53,7 @@ Partial Class BloodBank_SelectBagForDamageMarking
         RunScript("loadTabs();", True)
     End Sub
 
-    Public Function CheckBox() As [String]
+    Public Function CheckBox() As String
         Dim obj As New BloodBankBLL
         Dim objgen As New GenFunction
 
