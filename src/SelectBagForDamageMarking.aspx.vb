@@ -14,8 +14,6 @@ Imports System.Text
 Partial Class BloodBank_SelectBagForDamageMarking
     Inherits System.Web.UI.Page
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim objgen As New GenFunction
-
         If Me.Page.IsPostBack = False Then
             LblTitleName.Text = "Blood/Component Bag Damage / Unuseful / Expiry Marking"
             If Not IsNothing(Request("ShowExpiry")) AndAlso Request("ShowExpiry").Trim = 1 Then
@@ -215,8 +213,6 @@ Partial Class BloodBank_SelectBagForDamageMarking
         Try
             If e.CommandName = "EditItem" Then
                 If Val(e.CommandArgument) > 0 Then
-                    Dim row As GridViewRow = DirectCast(DirectCast(e.CommandSource, Control).NamingContainer, GridViewRow)
-                    Dim focusIndex As Integer = row.RowIndex
                     Dim BagNo As String = e.CommandArgument.ToString.Trim
 
                     RunScript("LoadEditTargetPage('" & BagNo & "')", True)
@@ -266,7 +262,6 @@ Partial Class BloodBank_SelectBagForDamageMarking
 
     Protected Sub btnRegistration_ServerClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRegistration.ServerClick
         Try
-            Dim url As String = Request.Url.ToString()
             Dim bagStatus As Boolean = False
 
             Dim obj As New BloodBankBLL
